@@ -407,7 +407,7 @@ Public Class frmMain
                 objRegistry.DeleteSubKey(strDomain)
                 ' An unmapped address gives the same name, so the key is deleted and recreated
                 ' with only the two values.
-                objRegistry.CreateSubKey(strNewDomainKey)
+                objRegistry.CreateSubKey(strNewDomainKey).Close()
 
                 objNewRegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_KEY & strNewDomainKey, True)
                 objNewRegistryKey.SetValue("Aliases", objAlias)
@@ -417,15 +417,15 @@ Public Class frmMain
                 txtStatus.AppendText("Renaming registry key " + strDomain + " to " + strNewDomainKey + vbCrLf)
             ElseIf Not Regex.Match(strDomain, "^\$virtual.*$").Success Then
                 objOldRegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_KEY & strDomain, True)
-                ' GetValue returns Nothing when Address is absent, and Regex.Match throws on a
-                ' null input.
-                If Regex.Match(objOldRegistryKey.GetValue("Address"), "^\d{1,3}\.\d{1,3}\.\d{1,3}\.\d{1,3}$").Success Then
+                ' GetValue returns Nothing when Address is absent; Convert.ToString makes it an empty
+                ' string, which the pattern does not match.
+                If Regex.Match(Convert.ToString(objOldRegistryKey.GetValue("Address")), "^\d{1,3}\.\d{1,3}\.\d{1,3}\.\d{1,3}$").Success Then
                     strNewDomainKey = TranslateIp(Convert.ToString(objOldRegistryKey.GetValue("Address")))
                     objOldRegistryKey.SetValue("Address", strNewDomainKey)
-                    objOldRegistryKey.Close()
 
                     txtStatus.AppendText("Changing ip binding value for " + strDomain + " to " + strNewDomainKey + vbCrLf)
                 End If
+                objOldRegistryKey.Close()
             End If
         Next
         objRegistry.Close()

@@ -2,7 +2,8 @@ Public Class ImailTests
 
     Private Const Domains As String = "Software\Ipswitch\Imail\Domains"
 
-    ' Writes a domain key named by this machine's address, a named domain and a virtual one bound to it,
+    ' Writes a domain key named by this machine's address, a named domain and a virtual one bound to it
+    ' and a named domain without an address,
     ' clicks Execute with Imail ticked and hands over to the test; the keys are removed afterwards.
     Private Shared Sub ExecuteOnDomains(ByVal check As Action(Of FormHarness, RegistryKey))
         Dim created As String = {"Software\Ipswitch", "Software\Ipswitch\Imail", Domains}.FirstOrDefault(Function(name) Registry.LocalMachine.OpenSubKey(name) Is Nothing)
@@ -16,10 +17,11 @@ Public Class ImailTests
                 For Each name As String In {"mail.test", "$virtual1"}
                     keys.CreateSubKey(name).SetValue("Address", harness.PublicIp)
                 Next
+                keys.CreateSubKey("bare.test").Close()
                 harness.Run("chkDoImail")
                 check(harness, keys)
             Finally
-                For Each name As String In {harness.PublicIp, harness.NatIp, "mail.test", "$virtual1"}
+                For Each name As String In {harness.PublicIp, harness.NatIp, "mail.test", "$virtual1", "bare.test"}
                     keys.DeleteSubKey(name, False)
                 Next
                 keys.Close()
