@@ -218,20 +218,20 @@ Public Class frmMain
                 For i = 0 To UBound(objFTPServices)
                     strRawBindInfo = objFTPServices(i)
                     strBindInfo = Split(strRawBindInfo, ":")
-                    strFtpBindIP = strBindInfo(0).ToString
-                    objIISItemCopy = CObj(strFtpBindIP)
+                    strFtpBindIP = strBindInfo(0)
+                    objIISItemCopy = strFtpBindIP
                     If (strFtpBindIP <> "") Then
-                        strFtpBindIP = CObj(TranslateIp(strFtpBindIP.ToString))
+                        strFtpBindIP = TranslateIp(strFtpBindIP)
                     End If
-                    strTcpPort = strBindInfo(1).ToString
+                    strTcpPort = strBindInfo(1)
                     If (strTcpPort = "") Then
                         strTcpPort = "21"
                     End If
                     objFtpServiceNames = strBindInfo(2)
                     If (objFtpServiceNames = objIISItemCopy) Then
-                        objFtpServiceNames = CObj(strFtpBindIP)
+                        objFtpServiceNames = strFtpBindIP
                     End If
-                    strRawBindInfo = CObj(strFtpBindIP & ":" & strTcpPort & ":" & objFtpServiceNames)
+                    strRawBindInfo = strFtpBindIP & ":" & strTcpPort & ":" & objFtpServiceNames
                     objFTPServices(i) = strRawBindInfo
                 Next
                 objIISItem.ServerBindings = objFTPServices
@@ -268,20 +268,20 @@ Public Class frmMain
                 For i = 0 To UBound(objSMTPServices)
                     strRawBindInfo = objSMTPServices(i)
                     strBindInfo = Split(strRawBindInfo, ":")
-                    strSmtpBindIP = strBindInfo(0).ToString
-                    objIISItemCopy = CObj(strSmtpBindIP)
+                    strSmtpBindIP = strBindInfo(0)
+                    objIISItemCopy = strSmtpBindIP
                     If (strSmtpBindIP <> "") Then
-                        strSmtpBindIP = CObj(TranslateIp(strSmtpBindIP.ToString))
+                        strSmtpBindIP = TranslateIp(strSmtpBindIP)
                     End If
-                    strSmtpBindPort = strBindInfo(1).ToString
+                    strSmtpBindPort = strBindInfo(1)
                     If (strSmtpBindPort = "") Then
                         strSmtpBindPort = "25"
                     End If
                     objSMTPServiceNames = strBindInfo(2)
                     If (objSMTPServiceNames = objIISItemCopy) Then
-                        objSMTPServiceNames = CObj(strSmtpBindIP)
+                        objSMTPServiceNames = strSmtpBindIP
                     End If
-                    strRawBindInfo = CObj(strSmtpBindIP & ":" & strSmtpBindPort & ":" & objSMTPServiceNames)
+                    strRawBindInfo = strSmtpBindIP & ":" & strSmtpBindPort & ":" & objSMTPServiceNames
                     objSMTPServices(i) = strRawBindInfo
                 Next
                 objIISItem.ServerBindings = objSMTPServices
@@ -318,23 +318,23 @@ Public Class frmMain
                 For i = 0 To UBound(objHTTPBindings)
                     strRawBindInfo = objHTTPBindings(i)
                     strBindInfo = Split(strRawBindInfo, ":")
-                    strWwwBindIP = strBindInfo(0).ToString
+                    strWwwBindIP = strBindInfo(0)
 
-                    objIISItemCopy = CObj(strWwwBindIP)
+                    objIISItemCopy = strWwwBindIP
 
                     ' An empty address field binds all unassigned addresses and is left as is.
                     If (strWwwBindIP <> "") Then
-                        strWwwBindIP = CObj(TranslateIp(strWwwBindIP.ToString))
+                        strWwwBindIP = TranslateIp(strWwwBindIP)
                     End If
-                    strWwwBindPort = strBindInfo(1).ToString
+                    strWwwBindPort = strBindInfo(1)
                     If (strWwwBindPort = "") Then
                         strWwwBindPort = "80"
                     End If
                     objWWWServiceNames = strBindInfo(2)
                     If (objWWWServiceNames = objIISItemCopy) Then
-                        objWWWServiceNames = CObj(strWwwBindIP)
+                        objWWWServiceNames = strWwwBindIP
                     End If
-                    strRawBindInfo = CObj(strWwwBindIP & ":" & strWwwBindPort & ":" & objWWWServiceNames)
+                    strRawBindInfo = strWwwBindIP & ":" & strWwwBindPort & ":" & objWWWServiceNames
                     objHTTPBindings(i) = strRawBindInfo
                 Next
                 objIISItem.ServerBindings = objHTTPBindings
@@ -347,22 +347,22 @@ Public Class frmMain
                 objHTTPSsecureBindings = objIISItem.SecureBindings
                 ' An empty SecureBindings list has an upper bound of -1; such sites are left
                 ' unwritten.
-                If (UBound(objHTTPSsecureBindings).ToString < 0) Then
+                If (UBound(objHTTPSsecureBindings) < 0) Then
 
                 Else
                     For i = 0 To UBound(objHTTPSsecureBindings)
                         strRawSSLBindInfo = objHTTPSsecureBindings(i)
                         strSSLBindInfo = Split(strRawSSLBindInfo, ":")
-                        strWwwBindIP = strSSLBindInfo(0).ToString
+                        strWwwBindIP = strSSLBindInfo(0)
                         If (strWwwBindIP <> "") Then
-                            strWwwBindIP = CObj(TranslateIp(strWwwBindIP))
+                            strWwwBindIP = TranslateIp(strWwwBindIP)
                         End If
-                        strWwwBindPort = strSSLBindInfo(1).ToString
+                        strWwwBindPort = strSSLBindInfo(1)
                         If (strWwwBindPort = "") Then
                             strWwwBindPort = "443"
                         End If
                         ' Secure bindings are rebuilt with an empty third field, whatever it held.
-                        strRawSSLBindInfo = CObj(strWwwBindIP & ":" & strWwwBindPort & ":" & "")
+                        strRawSSLBindInfo = strWwwBindIP & ":" & strWwwBindPort & ":"
                         objHTTPSsecureBindings(i) = strRawSSLBindInfo
                     Next
                     objIISItem.SecureBindings = objHTTPSsecureBindings
