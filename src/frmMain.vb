@@ -199,11 +199,11 @@ Public Class frmMain
     Public Sub RemapIISFTPHeaders()
 
         Dim objIISService = GetObject("IIS://LocalHost/MSFTPSVC")
-        Dim objIISItem, objFTPServices, strBindInfo, strRawBindInfo
+        Dim objIISItem, objFTPBindings, strBindInfo, strRawBindInfo
 
         Dim strFtpBindIP As Object
-        Dim i As Integer, strTcpPort As Object
-        Dim objFTPServerComment As Object, objIISItemCopy As Object, objFtpServiceNames As Object
+        Dim i As Integer, strFtpBindPort As Object
+        Dim objFTPServerComment As Object, objOldBindIP As Object, objFtpHostHeader As Object
 
 
         For Each objIISItem In objIISService
@@ -212,29 +212,29 @@ Public Class frmMain
                 strBindInfo = Nothing
                 objFTPServerComment = Convert.ToString(objIISItem.ServerComment)
                 txtStatus.AppendText("Current Site - " & objFTPServerComment & vbCrLf)
-                objFTPServices = objIISItem.ServerBindings
+                objFTPBindings = objIISItem.ServerBindings
                 ' Same "address:port:host header" layout as the web bindings; an empty address is
                 ' kept and the host header follows the address only when it matched it.
-                For i = 0 To UBound(objFTPServices)
-                    strRawBindInfo = objFTPServices(i)
+                For i = 0 To UBound(objFTPBindings)
+                    strRawBindInfo = objFTPBindings(i)
                     strBindInfo = Split(strRawBindInfo, ":")
                     strFtpBindIP = strBindInfo(0)
-                    objIISItemCopy = strFtpBindIP
+                    objOldBindIP = strFtpBindIP
                     If (strFtpBindIP <> "") Then
                         strFtpBindIP = TranslateIp(strFtpBindIP)
                     End If
-                    strTcpPort = strBindInfo(1)
-                    If (strTcpPort = "") Then
-                        strTcpPort = "21"
+                    strFtpBindPort = strBindInfo(1)
+                    If (strFtpBindPort = "") Then
+                        strFtpBindPort = "21"
                     End If
-                    objFtpServiceNames = strBindInfo(2)
-                    If (objFtpServiceNames = objIISItemCopy) Then
-                        objFtpServiceNames = strFtpBindIP
+                    objFtpHostHeader = strBindInfo(2)
+                    If (objFtpHostHeader = objOldBindIP) Then
+                        objFtpHostHeader = strFtpBindIP
                     End If
-                    strRawBindInfo = strFtpBindIP & ":" & strTcpPort & ":" & objFtpServiceNames
-                    objFTPServices(i) = strRawBindInfo
+                    strRawBindInfo = strFtpBindIP & ":" & strFtpBindPort & ":" & objFtpHostHeader
+                    objFTPBindings(i) = strRawBindInfo
                 Next
-                objIISItem.ServerBindings = objFTPServices
+                objIISItem.ServerBindings = objFTPBindings
                 objIISItem.SetInfo()
                 txtStatus.AppendText("FTP Bindings [OK]" + vbCrLf)
             End If
@@ -247,11 +247,11 @@ Public Class frmMain
     Public Sub RemapIISSMTPHeaders()
 
         Dim objIISService = GetObject("IIS://LocalHost/SMTPSVC")
-        Dim objIISItem, objSMTPServices, strBindInfo, strRawBindInfo
+        Dim objIISItem, objSMTPBindings, strBindInfo, strRawBindInfo
 
         Dim strSmtpBindIP As Object, strSmtpBindPort As Object
         Dim i As Integer
-        Dim objSMTPServerComment As Object, objIISItemCopy As Object, objSMTPServiceNames As Object
+        Dim objSMTPServerComment As Object, objOldBindIP As Object, objSMTPHostHeader As Object
 
         'Parse Service Collection to find IIS SMTP Service
         For Each objIISItem In objIISService
@@ -261,15 +261,15 @@ Public Class frmMain
                 strBindInfo = Nothing
                 objSMTPServerComment = Convert.ToString(objIISItem.ServerComment)
                 txtStatus.AppendText("Current Site - " & objSMTPServerComment & vbCrLf)
-                objSMTPServices = objIISItem.ServerBindings
+                objSMTPBindings = objIISItem.ServerBindings
 
                 ' Same layout and host header rule as the FTP and web bindings, with port 25 as
                 ' the default.
-                For i = 0 To UBound(objSMTPServices)
-                    strRawBindInfo = objSMTPServices(i)
+                For i = 0 To UBound(objSMTPBindings)
+                    strRawBindInfo = objSMTPBindings(i)
                     strBindInfo = Split(strRawBindInfo, ":")
                     strSmtpBindIP = strBindInfo(0)
-                    objIISItemCopy = strSmtpBindIP
+                    objOldBindIP = strSmtpBindIP
                     If (strSmtpBindIP <> "") Then
                         strSmtpBindIP = TranslateIp(strSmtpBindIP)
                     End If
@@ -277,14 +277,14 @@ Public Class frmMain
                     If (strSmtpBindPort = "") Then
                         strSmtpBindPort = "25"
                     End If
-                    objSMTPServiceNames = strBindInfo(2)
-                    If (objSMTPServiceNames = objIISItemCopy) Then
-                        objSMTPServiceNames = strSmtpBindIP
+                    objSMTPHostHeader = strBindInfo(2)
+                    If (objSMTPHostHeader = objOldBindIP) Then
+                        objSMTPHostHeader = strSmtpBindIP
                     End If
-                    strRawBindInfo = strSmtpBindIP & ":" & strSmtpBindPort & ":" & objSMTPServiceNames
-                    objSMTPServices(i) = strRawBindInfo
+                    strRawBindInfo = strSmtpBindIP & ":" & strSmtpBindPort & ":" & objSMTPHostHeader
+                    objSMTPBindings(i) = strRawBindInfo
                 Next
-                objIISItem.ServerBindings = objSMTPServices
+                objIISItem.ServerBindings = objSMTPBindings
                 objIISItem.SetInfo()
                 txtStatus.AppendText("SMTP Bindings [OK]" + vbCrLf)
             End If
@@ -297,11 +297,11 @@ Public Class frmMain
     Public Sub RemapIISWWWHeaders()
 
         Dim objIISService = GetObject("IIS://LocalHost/W3SVC")
-        Dim objIISItem, objHTTPBindings, strBindInfo, strRawBindInfo, objHTTPSsecureBindings, strSSLBindInfo, strRawSSLBindInfo
+        Dim objIISItem, objHTTPBindings, strBindInfo, strRawBindInfo, objHTTPSBindings, strSSLBindInfo, strRawSSLBindInfo
 
         Dim strWwwBindIP As Object, strWwwBindPort As Object
         Dim i As Integer
-        Dim objHTTPServerComment As Object, objIISItemCopy As Object, objWWWServiceNames As Object
+        Dim objHTTPServerComment As Object, objOldBindIP As Object, objWWWHostHeader As Object
 
         'Parse Service Collection to find IIS WWW Service
         For Each objIISItem In objIISService
@@ -320,7 +320,7 @@ Public Class frmMain
                     strBindInfo = Split(strRawBindInfo, ":")
                     strWwwBindIP = strBindInfo(0)
 
-                    objIISItemCopy = strWwwBindIP
+                    objOldBindIP = strWwwBindIP
 
                     ' An empty address field binds all unassigned addresses and is left as is.
                     If (strWwwBindIP <> "") Then
@@ -330,11 +330,11 @@ Public Class frmMain
                     If (strWwwBindPort = "") Then
                         strWwwBindPort = "80"
                     End If
-                    objWWWServiceNames = strBindInfo(2)
-                    If (objWWWServiceNames = objIISItemCopy) Then
-                        objWWWServiceNames = strWwwBindIP
+                    objWWWHostHeader = strBindInfo(2)
+                    If (objWWWHostHeader = objOldBindIP) Then
+                        objWWWHostHeader = strWwwBindIP
                     End If
-                    strRawBindInfo = strWwwBindIP & ":" & strWwwBindPort & ":" & objWWWServiceNames
+                    strRawBindInfo = strWwwBindIP & ":" & strWwwBindPort & ":" & objWWWHostHeader
                     objHTTPBindings(i) = strRawBindInfo
                 Next
                 objIISItem.ServerBindings = objHTTPBindings
@@ -344,14 +344,14 @@ Public Class frmMain
                 txtStatus.AppendText("HTTP Bindings [OK]" + vbCrLf)
                 strRawSSLBindInfo = Nothing
                 strSSLBindInfo = Nothing
-                objHTTPSsecureBindings = objIISItem.SecureBindings
+                objHTTPSBindings = objIISItem.SecureBindings
                 ' An empty SecureBindings list has an upper bound of -1; such sites are left
                 ' unwritten.
-                If (UBound(objHTTPSsecureBindings) < 0) Then
+                If (UBound(objHTTPSBindings) < 0) Then
 
                 Else
-                    For i = 0 To UBound(objHTTPSsecureBindings)
-                        strRawSSLBindInfo = objHTTPSsecureBindings(i)
+                    For i = 0 To UBound(objHTTPSBindings)
+                        strRawSSLBindInfo = objHTTPSBindings(i)
                         strSSLBindInfo = Split(strRawSSLBindInfo, ":")
                         strWwwBindIP = strSSLBindInfo(0)
                         If (strWwwBindIP <> "") Then
@@ -363,9 +363,9 @@ Public Class frmMain
                         End If
                         ' Secure bindings are rebuilt with an empty third field, whatever it held.
                         strRawSSLBindInfo = strWwwBindIP & ":" & strWwwBindPort & ":"
-                        objHTTPSsecureBindings(i) = strRawSSLBindInfo
+                        objHTTPSBindings(i) = strRawSSLBindInfo
                     Next
-                    objIISItem.SecureBindings = objHTTPSsecureBindings
+                    objIISItem.SecureBindings = objHTTPSBindings
                     objIISItem.SetInfo()
                 End If
 
@@ -385,7 +385,7 @@ Public Class frmMain
         Dim objNewRegistryKey As Microsoft.Win32.RegistryKey
         Dim objOldRegistryKey As Microsoft.Win32.RegistryKey
 
-        Dim strDomain, strNewDomainKey, strOldDomainKey As String
+        Dim strDomain, strNewDomainKey, strOfficialName As String
         Dim objAlias
 
         objRegistry = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_KEY, True)
@@ -398,7 +398,7 @@ Public Class frmMain
                 strNewDomainKey = TranslateIp(strDomain)
                 objDomainKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_KEY & strDomain, False)
                 objAlias = objDomainKey.GetValue("Aliases")
-                strOldDomainKey = Convert.ToString(objDomainKey.GetValue("Official"))
+                strOfficialName = Convert.ToString(objDomainKey.GetValue("Official"))
                 objDomainKey.Close()
 
                 ' The values are read and the old key closed before deletion. Only Aliases and
@@ -411,7 +411,7 @@ Public Class frmMain
 
                 objNewRegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(REGISTRY_KEY & strNewDomainKey, True)
                 objNewRegistryKey.SetValue("Aliases", objAlias)
-                objNewRegistryKey.SetValue("Official", strOldDomainKey)
+                objNewRegistryKey.SetValue("Official", strOfficialName)
                 objNewRegistryKey.Close()
 
                 txtStatus.AppendText("Renaming registry key " + strDomain + " to " + strNewDomainKey + vbCrLf)
@@ -436,13 +436,13 @@ Public Class frmMain
     Public Sub ReportIpChanges()
         Dim strEntry
         Dim strTextOut As String
-        Dim arrKeys As String
+        Dim strMapEntry As String
         strTextOut = ""
         txtStatus.AppendText(vbCrLf + "Ip Translation Map:" + vbCrLf)
         For Each strEntry In hshIpMapTable.Keys
             ' Shows the map in the direction of the current run.
-            arrKeys = Convert.ToString(strEntry) + " --> " + (hshIpMapTable(strEntry).ToString.Trim)
-            txtStatus.AppendText(strTextOut & arrKeys + vbCrLf)
+            strMapEntry = Convert.ToString(strEntry) + " --> " + (hshIpMapTable(strEntry).ToString.Trim)
+            txtStatus.AppendText(strTextOut & strMapEntry + vbCrLf)
         Next
     End Sub
 
