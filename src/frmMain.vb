@@ -42,7 +42,6 @@ Public Class frmMain
         Dim objWmiService As ManagementObjectSearcher = New ManagementObjectSearcher()
         Dim objItems As ManagementObjectCollection
         Dim objItem As ManagementObject
-        Dim strRetVal As String = ""
 
         Dim objQuery As ObjectQuery = New ObjectQuery()
         Dim currentService As String
@@ -435,14 +434,12 @@ Public Class frmMain
     'Prints out a list of new and old ips to the status window
     Public Sub ReportIpChanges()
         Dim strEntry
-        Dim strTextOut As String
         Dim strMapEntry As String
-        strTextOut = ""
         txtStatus.AppendText(vbCrLf + "Ip Translation Map:" + vbCrLf)
         For Each strEntry In hshIpMapTable.Keys
             ' Shows the map in the direction of the current run.
             strMapEntry = Convert.ToString(strEntry) + " --> " + (hshIpMapTable(strEntry).ToString.Trim)
-            txtStatus.AppendText(strTextOut & strMapEntry + vbCrLf)
+            txtStatus.AppendText(strMapEntry + vbCrLf)
         Next
     End Sub
 
