@@ -2,9 +2,9 @@ Public Class ImailTests
 
     Private Const Domains As String = "Software\Ipswitch\Imail\Domains"
 
-    ' Writes a domain key named by this machine's address, a named domain and a virtual one bound to it
-    ' and a named domain without an address,
-    ' clicks Execute with Imail ticked and hands over to the test; the keys are removed afterwards.
+    ' Writes a domain key named by this machine's address, a named domain and a virtual one bound to it,
+    ' and a named domain without an address; clicks Execute with Imail ticked and hands over to the
+    ' test. The keys are removed afterwards.
     Private Shared Sub ExecuteOnDomains(ByVal check As Action(Of FormHarness, RegistryKey))
         Dim created As String = {"Software\Ipswitch", "Software\Ipswitch\Imail", Domains}.FirstOrDefault(Function(name) Registry.LocalMachine.OpenSubKey(name) Is Nothing)
         Using harness As New FormHarness("IMail Server")
