@@ -67,6 +67,15 @@ Friend Class FormHarness
         End Using
     End Sub
 
+    ' Waits until the window manager has made the form the active window, as SendKeys types into that window.
+    Public Sub WaitUntilActive()
+        Dim deadline As Date = Date.Now.AddSeconds(10)
+        Do Until System.Windows.Forms.Form.ActiveForm Is Form OrElse Date.Now > deadline
+            Form.Activate()
+            Pump()
+        Loop
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Form.Dispose()
         File.Delete(Metabase)

@@ -44,6 +44,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub TypingKeepsDigitsBlocksLettersAndMovesOnAtPunctuation()
         Using harness As New FormHarness()
+            harness.WaitUntilActive()
             Dim first = harness.Control(Of TextBox)("txtNewIp1")
             first.Focus()
             SendKeys.Send("1a2.")
